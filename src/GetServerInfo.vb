@@ -21,9 +21,9 @@ Public Class GetServerInfo
         ' Connecting the UDP socket sets the default peer, so Send and Receive need no endpoint.
         Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
 
-        ' The value is in milliseconds. A reply slower than 5 ms makes Receive throw, and the
+        ' The value is in milliseconds. A reply slower than 1 second makes Receive throw, and the
         ' method then returns an empty string.
-        socket.ReceiveTimeout = 5
+        socket.ReceiveTimeout = 1000
         ' IPAddress.Parse accepts only numeric addresses. A host name throws here, outside the
         ' Try.
         socket.Connect(IPAddress.Parse(hostaddress), port)
@@ -51,6 +51,8 @@ Public Class GetServerInfo
             recieved = ""
         End Try
 
+        socket.Close()
+        sendUdpClient.Close()
         Return recieved
 
     End Function
@@ -109,9 +111,11 @@ Public Class GetServerInfo
             Dim output As String = strResponse
 
             ' 12 is the length of "sv_hostname\". For "\sv_hostname\My Server\mapname\q3dm17" this
-            ' gives "My Server" before colour codes are stripped. Any exception returns "".
+            ' gives "My Server" before colour codes are stripped. The value ends at the next
+            ' backslash or at the end of the line. A missing key or any exception returns "".
             startPos = (output.IndexOf("sv_hostname\")) + 12
-            endPos = output.IndexOf("\", startPos)
+            If startPos < 12 Then Return ""
+            endPos = output.IndexOfAny(New Char() {"\"c, ControlChars.Lf}, startPos)
             output = output.Substring(startPos, endPos - startPos)
             output = RemoveColourInformation(output)
 
@@ -132,7 +136,8 @@ Public Class GetServerInfo
 
             ' 8 is the length of "mapname\".
             startPos = (output.IndexOf("mapname\")) + 8
-            endPos = output.IndexOf("\", startPos)
+            If startPos < 8 Then Return ""
+            endPos = output.IndexOfAny(New Char() {"\"c, ControlChars.Lf}, startPos)
             output = output.Substring(startPos, endPos - startPos)
 
             Return output
@@ -152,7 +157,8 @@ Public Class GetServerInfo
 
             ' 14 is the length of "sv_maxclients\". The value is returned as text, not a number.
             startPos = (output.IndexOf("sv_maxclients\")) + 14
-            endPos = output.IndexOf("\", startPos)
+            If startPos < 14 Then Return ""
+            endPos = output.IndexOfAny(New Char() {"\"c, ControlChars.Lf}, startPos)
             output = output.Substring(startPos, endPos - startPos)
 
             Return output

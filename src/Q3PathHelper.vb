@@ -109,6 +109,7 @@ Public Class Q3PathHelper
         objProcess.StartInfo.Arguments = "+connect " & connectString
         ' Start process
         objProcess.Start()
+        objProcess.Dispose()
 
     End Sub
 

@@ -2,6 +2,8 @@ Public Class frmMain
 
     Dim serverInfoProvider As New GetServerInfo
     Dim pathProvider As New Q3PathHelper
+    ' One regular font serves every player node, so a rebuilt tree allocates none.
+    Dim playerNodeFont As New Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         UpdateTreeView("")
@@ -61,10 +63,10 @@ Public Class frmMain
                     tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strTemp & " (Score: " & strScoreTemp & ", Ping: " & strPingTemp & ")")
                     ' The tree font is bold, so player nodes are set to regular to stand apart
                     ' from server nodes.
-                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = New Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
+                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = playerNodeFont
                 ElseIf strName.Length = 0 Then
                     tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strTemp & " (Score: " & strScoreTemp & ", Ping: " & strPingTemp & ")")
-                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = New Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
+                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = playerNodeFont
                 End If
 
             Next

@@ -1,3 +1,5 @@
+Imports System.Net
+Imports System.Net.Sockets
 Imports System.Reflection
 
 Public Class MainWindowTests
@@ -16,17 +18,30 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ListsEachServerWithItsPlayers()
+        ' A server across a network answers after some milliseconds: this one after 100.
+        Dim farServer As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
+        Task.Run(Sub()
+                     Dim client As New IPEndPoint(IPAddress.Any, 0)
+                     farServer.Receive(client)
+                     Threading.Thread.Sleep(100)
+                     Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("....statusResponse" & vbLf & "\sv_hostname\Far\mapname\q3dm6\sv_maxclients\4\" & vbLf & "1 150 ""Grunt""" & vbLf)
+                     farServer.Send(reply, reply.Length, client)
+                 End Sub)
+
         Using window As frmMain = ShowMainWindow(
                 StartServer("^1Red ^7Arena", "q3dm17", "16", "12", "50", "^2Big Guy", "3", "80", "Sarge"),
                 "127.0.0.1:" & FreePort(),
-                StartServer("Blue Base", "q3tourney2", "2", "7", "20", "Doom"))
+                StartServer("Blue Base", "q3tourney2", "2", "7", "20", "Doom"),
+                farServer.Client.LocalEndPoint.ToString())
 
-            Assert.Equal({"Red Arena (Map: q3dm17, Max Players: 16)", " (Map: , Max Players: )", "Blue Base (Map: q3tourney2, Max Players: 2)"},
+            Assert.Equal({"Red Arena (Map: q3dm17, Max Players: 16)", " (Map: , Max Players: )", "Blue Base (Map: q3tourney2, Max Players: 2)", "Far (Map: q3dm6, Max Players: 4)"},
                          NodeTexts(window.tvPlayers.Nodes))
             Assert.Equal({" Big Guy (Score: 12, Ping: 50)", " Sarge (Score: 3, Ping: 80)"}, NodeTexts(window.tvPlayers.Nodes(0).Nodes))
             Assert.Empty(window.tvPlayers.Nodes(1).Nodes)
             Assert.Equal({" Doom (Score: 7, Ping: 20)"}, NodeTexts(window.tvPlayers.Nodes(2).Nodes))
+            Assert.Equal({" Grunt (Score: 1, Ping: 150)"}, NodeTexts(window.tvPlayers.Nodes(3).Nodes))
         End Using
+        farServer.Close()
     End Sub
 
     <Fact>

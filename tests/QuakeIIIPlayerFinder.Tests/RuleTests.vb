@@ -8,8 +8,8 @@ Public Class RuleTests
         Dim status As String = "....statusResponse" & vbLf & "\sv_hostname\^1Red ^7Arena\mapname\q3dm17\sv_maxclients\16" & vbLf
         Assert.Equal("Red Arena", info.GetHostnameFromResponse(status))
         Assert.Equal("q3dm17", info.GetMapFromResponse(status))
-        ' A value with no key after it gives "".
-        Assert.Equal("", info.GetMaxClientsFromResponse(status))
+        ' The last value ends at the end of its line.
+        Assert.Equal("16", info.GetMaxClientsFromResponse(status))
     End Sub
 
     <Fact>
