@@ -14,9 +14,6 @@ Public Class GetServerInfo
     ''' <remarks></remarks>
     Public Function GetServerStatus(ByVal hostaddress As String, ByVal port As Integer)
 
-        ' Create new UDP client to send data
-        Dim sendUdpClient As New UdpClient
-        Dim response As String
         dim recieved as Object
         ' Connecting the UDP socket sets the default peer, so Send and Receive need no endpoint.
         Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
@@ -32,15 +29,14 @@ Public Class GetServerInfo
 
         ' Only the five placeholder characters are overwritten. The packet is four 255 bytes, one
         ' 2, then "getstatus" in ASCII.
-        sendData(0) = Byte.Parse("255")
-        sendData(1) = Byte.Parse("255")
-        sendData(2) = Byte.Parse("255")
-        sendData(3) = Byte.Parse("255")
-        sendData(4) = Byte.Parse("02")
+        sendData(0) = 255
+        sendData(1) = 255
+        sendData(2) = 255
+        sendData(3) = 255
+        sendData(4) = 2
 
-        Dim iep As New IPEndPoint(IPAddress.Any, 0)
         ' Send server command to the server
-        response = socket.Send(sendData, SocketFlags.None)
+        socket.Send(sendData, SocketFlags.None)
 
         ' The upper bound is 65000, so the buffer holds 65001 bytes.
         Dim _recievedata As [Byte]() = New [Byte](65000) {}
@@ -52,7 +48,6 @@ Public Class GetServerInfo
         End Try
 
         socket.Close()
-        sendUdpClient.Close()
         Return recieved
 
     End Function
