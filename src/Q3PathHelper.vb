@@ -96,15 +96,15 @@ Public Class Q3PathHelper
 
     Public Sub LaunchGame(ByVal connectString As String)
 
-        Dim strQ3ExeFolder As String = GetPath()
-        Dim strQ3Folder As String = GetFolderFromPath(strQ3ExeFolder)
+        Dim strQ3ExePath As String = GetPath()
+        Dim strQ3Folder As String = GetFolderFromPath(strQ3ExePath)
 
         Dim objProcess As New Process
 
         ' Quake needs to run with the working directory of the Quake Folder.
         objProcess.StartInfo.WorkingDirectory = strQ3Folder
         ' Path of executable
-        objProcess.StartInfo.FileName = strQ3ExeFolder
+        objProcess.StartInfo.FileName = strQ3ExePath
         ' Once launched connects to the Quake 3 server
         objProcess.StartInfo.Arguments = "+connect " & connectString
         ' Start process

@@ -13,12 +13,12 @@ Public Class ServerListParser
 
             ' Lines are kept as read, blank ones included. On failure the list keeps whatever was
             ' read before the error.
-            Dim filePath As New StreamReader(strPath)
-            While Not filePath.EndOfStream
-                ListOfServers.Add(filePath.ReadLine)
+            Dim objReader As New StreamReader(strPath)
+            While Not objReader.EndOfStream
+                ListOfServers.Add(objReader.ReadLine)
             End While
 
-            filePath.Close()
+            objReader.Close()
 
         Catch ex As Exception
 

@@ -31,11 +31,11 @@ Public Class frmMain
         Dim objParser As New ServerListParser("serverlist.txt")
         Dim Server As String
         Dim strResponse As String
-        Dim subToChange As String
+        Dim strServerText As String
         Dim players As Collections.Generic.List(Of String)
-        Dim strTemp As String
-        Dim strPingTemp As String
-        Dim strScoreTemp As String
+        Dim strPlayerName As String
+        Dim strPing As String
+        Dim strScore As String
 
         ' The tree is rebuilt on each search, so the list file is re-read and every server is
         ' queried again.
@@ -43,29 +43,29 @@ Public Class frmMain
 
         For Each Server In objParser.ListOfServers
             strResponse = serverInfoProvider.GetServerStatus(objParser.GetServerIP(Server), objParser.GetServerPort(Server))
-            subToChange = serverInfoProvider.GetHostnameFromResponse(strResponse) & " (Map: " & serverInfoProvider.GetMapFromResponse(strResponse) & ", Max Players: " & serverInfoProvider.GetMaxClientsFromResponse(strResponse) & ")"
-            tvPlayers.Nodes.Add(subToChange)
+            strServerText = serverInfoProvider.GetHostnameFromResponse(strResponse) & " (Map: " & serverInfoProvider.GetMapFromResponse(strResponse) & ", Max Players: " & serverInfoProvider.GetMaxClientsFromResponse(strResponse) & ")"
+            tvPlayers.Nodes.Add(strServerText)
             ' The server list entry is kept on the server node so Connect can find it from either
             ' a server or a player under it.
             tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Tag = Server
 
             players = serverInfoProvider.GetPlayerListFromStatus(strResponse)
             For Each line As String In players
-                strTemp = serverInfoProvider.GetNameFromPlayerListVal(line)
-                strScoreTemp = serverInfoProvider.GetScoreFromPlayerListVal(line)
-                strPingTemp = serverInfoProvider.GetPingFromPlayerListVal(line)
-                strTemp = serverInfoProvider.RemoveColourInformation(strTemp)
+                strPlayerName = serverInfoProvider.GetNameFromPlayerListVal(line)
+                strScore = serverInfoProvider.GetScoreFromPlayerListVal(line)
+                strPing = serverInfoProvider.GetPingFromPlayerListVal(line)
+                strPlayerName = serverInfoProvider.RemoveColourInformation(strPlayerName)
 
                 ' An empty search lists every player. Otherwise the match is case-sensitive and
                 ' runs on the name after its colour codes are stripped. A server with no match
                 ' still shows, with no children.
-                If strName.Length > 0 And strTemp.Contains(strName) Then
-                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strTemp & " (Score: " & strScoreTemp & ", Ping: " & strPingTemp & ")")
+                If strName.Length > 0 And strPlayerName.Contains(strName) Then
+                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strPlayerName & " (Score: " & strScore & ", Ping: " & strPing & ")")
                     ' The tree font is bold, so player nodes are set to regular to stand apart
                     ' from server nodes.
                     tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = playerNodeFont
                 ElseIf strName.Length = 0 Then
-                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strTemp & " (Score: " & strScoreTemp & ", Ping: " & strPingTemp & ")")
+                    tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Add(strPlayerName & " (Score: " & strScore & ", Ping: " & strPing & ")")
                     tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes(tvPlayers.Nodes(tvPlayers.Nodes.Count - 1).Nodes.Count - 1).NodeFont = playerNodeFont
                 End If
 
